@@ -3,6 +3,8 @@ Imports System.Text
 Imports System.Net.Mail
 
 Public Class eMail
+    ' The file chosen with btnAddAttachment; btnSend attaches it.
+    Private sAnhang As String = ""
 
     Private Sub eMail_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
@@ -14,7 +16,8 @@ Public Class eMail
         Dim myMailMessage As New MailMessage
 
         ' Erstellt einen SMTP-Client, der zum Versenden von eMail-Nachrichten erforderlich ist. Hier als Beispiel ein Web-Server.
-        Dim mySmtpClient As New SmtpClient("smtp.1und1.de", 25)
+        ' Der Servername steht in der App.config (appSettings, SmtpServer).
+        Dim mySmtpClient As New SmtpClient(System.Configuration.ConfigurationManager.AppSettings("SmtpServer"), 25)
         ' Definieren der eMail-Nachricht für den Empfänger
         Dim mailMessage As New MailMessage
         ' Als Anmeldedaten können eine Kombination aus Benutzername und Kennwort für den Server angegeben werden.
@@ -30,6 +33,7 @@ Public Class eMail
             .Subject = "test"
             .IsBodyHtml = False
             .Body = "Ich bin eine kleine Email"
+            If sAnhang <> "" Then .Attachments.Add(New Attachment(sAnhang))
         End With
 
         ' Send blocks the form until the server answers or the client times out; any failure,
@@ -55,6 +59,7 @@ Public Class eMail
         thefiledialog.CheckPathExists = True
 
         If thefiledialog.ShowDialog(Me) = DialogResult.OK Then
+            sAnhang = thefiledialog.FileName
         End If
 
 

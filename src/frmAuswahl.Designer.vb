@@ -29,6 +29,7 @@ Partial Class frmAuswahl
         Me.DateiToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem
         Me.EinstellungenToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem
         Me.ToolStripMenuItem1 = New System.Windows.Forms.ToolStripSeparator
+        Me.EMailToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem
         Me.BeendenToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem
         Me.cmdDatenInsInternet = New System.Windows.Forms.Button
         Me.cmdListenAusinternet = New System.Windows.Forms.Button
@@ -74,7 +75,7 @@ Partial Class frmAuswahl
         '
         'DateiToolStripMenuItem
         '
-        Me.DateiToolStripMenuItem.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.EinstellungenToolStripMenuItem, Me.ToolStripMenuItem1, Me.BeendenToolStripMenuItem})
+        Me.DateiToolStripMenuItem.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.EinstellungenToolStripMenuItem, Me.ToolStripMenuItem1, Me.EMailToolStripMenuItem, Me.BeendenToolStripMenuItem})
         Me.DateiToolStripMenuItem.Name = "DateiToolStripMenuItem"
         Me.DateiToolStripMenuItem.Size = New System.Drawing.Size(44, 20)
         Me.DateiToolStripMenuItem.Text = "&Datei"
@@ -91,6 +92,12 @@ Partial Class frmAuswahl
         Me.ToolStripMenuItem1.Name = "ToolStripMenuItem1"
         Me.ToolStripMenuItem1.Size = New System.Drawing.Size(149, 6)
         Me.ToolStripMenuItem1.Visible = False
+        '
+        'EMailToolStripMenuItem
+        '
+        Me.EMailToolStripMenuItem.Name = "EMailToolStripMenuItem"
+        Me.EMailToolStripMenuItem.Size = New System.Drawing.Size(152, 22)
+        Me.EMailToolStripMenuItem.Text = "e&Mail senden"
         '
         'BeendenToolStripMenuItem
         '
@@ -176,6 +183,7 @@ Partial Class frmAuswahl
     Friend WithEvents DateiToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents EinstellungenToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents ToolStripMenuItem1 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents EMailToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents BeendenToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents cmdDatenInsInternet As System.Windows.Forms.Button
     Friend WithEvents cmdListenAusinternet As System.Windows.Forms.Button

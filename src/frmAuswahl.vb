@@ -8,6 +8,10 @@ Public Class frmAuswahl
         Me.Close()
     End Sub
 
+    Private Sub EMailToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles EMailToolStripMenuItem.Click
+        eMail.ShowDialog()
+    End Sub
+
     Private Sub cmdLesen_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdLesen.Click
         KeineListen = True
         frmStart.ShowDialog()
@@ -33,9 +37,8 @@ Public Class frmAuswahl
         Try
             Dim WebS As String
             WebS = ""
-            WebS = System.IO.Path.GetDirectoryName(System.Reflection.Assembly.GetExecutingAssembly().GetName().CodeBase)
-            ' CodeBase is a URI, so GetDirectoryName returns e.g. "file:\C:\Prog"; dropping the
-            ' first 6 characters leaves "C:\Prog".
+            WebS = System.IO.Path.GetDirectoryName(System.Reflection.Assembly.GetExecutingAssembly().Location)
+            ' Location is a plain path, e.g. "C:\Prog"; a leading "file:\" is dropped all the same.
             If Strings.Left(WebS, 6) = "file:\" Then WebS = Strings.Right(WebS, Len(WebS) - 6)
             Dim strExeFile As String = WebS & "\Webservice.exe"
             Dim Proc1 As New Process()

@@ -69,7 +69,7 @@ Public Class frmStart
 
             'Pfad bestimmen in dem danoe Exe_File steht
             Try
-                spath = System.IO.Path.GetDirectoryName(System.Reflection.Assembly.GetExecutingAssembly.GetName.CodeBase)
+                spath = System.IO.Path.GetDirectoryName(System.Reflection.Assembly.GetExecutingAssembly.Location)
             Catch
                 MsgBox("Pfad der Anwendung konnte nicht gefunden werden.")
                 Application.DoEvents()
@@ -657,8 +657,8 @@ Freigeben:
             ' --die Files auswaehlen
             For Each spath In sServerFiles
                 ' The last backslash-separated part of the full path is the bare file name, which
-                ' picks the target folder.
-                Position = Split(spath, "\")
+                ' picks the target folder. A "/" counts as a "\", as Mono gives paths.
+                Position = Split(Replace(spath, "/", "\"), "\")
                 Verzeichnis = Position(UBound(Position))
 
                 If Verzeichnis = "W_SBK.exe" Then
@@ -1089,6 +1089,13 @@ Freigeben:
         Catch
             sVersion_Blue = ""
         End Try
+    End Sub
+
+    ''' <summary>
+    ''' Hands the guest-only setting on to the form's own ActiveSync object.
+    ''' </summary>
+    Private Sub GastLEsen(ByVal bGast As Boolean)
+        rap.ActiveSync.ConnectAsGuestOnly = bGast
     End Sub
 
     ''' <summary>
