@@ -2,9 +2,6 @@
 ''' The eMail window, opened from the Datei menu, sends to the server that App.config names: here
 ''' 127.0.0.1, where the test starts Debian's aiosmtpd, which prints each mail it receives.
 ''' </summary>
-Imports System.Linq
-Imports System.Net.Sockets
-
 Module EMailTests
     Private Function Senden(ByVal anhang As String) As Bedienung
         Dim b As New Bedienung

@@ -1,9 +1,5 @@
 ' The test program: Main runs every Sub named Test_... and ends with "N passed, N failed". Started
 ' with arguments, it is the child process of a command-line test (Kommandozeile.Kind).
-Imports System.Linq
-Imports System.Reflection
-Imports System.Diagnostics
-
 Module Testlauf
     <STAThread()> _
     Function Main(ByVal args As String()) As Integer

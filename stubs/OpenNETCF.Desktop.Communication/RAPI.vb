@@ -1,8 +1,6 @@
 ' Stand-in for the OpenNETCF desktop communication library, which reaches a handheld scanner
 ' docked through ActiveSync. There is no such device here: a folder named by the environment
 ' variable RAPI_DEVICE_DIR stands for the device's file system. Only what frmStart uses is here.
-Imports System.Text.RegularExpressions
-
 Namespace OpenNETCF.Desktop.Communication
 
     Public Delegate Sub ActiveHandler()
