@@ -3,7 +3,10 @@
 ''' 127.0.0.1, where the test starts Debian's aiosmtpd, which prints each mail it receives.
 ''' </summary>
 Module EMailTests
-    Private Function Senden(ByVal anhang As String) As Bedienung
+    ''' <summary>Opens the window from the Datei menu, attaches a file and sends.</summary>
+    Private Function Senden() As Bedienung
+        Dim anhang As String = Path.Combine(Geraet, "anhang.txt")
+        Schreiben(anhang, "Anhang")
         Dim b As New Bedienung
         Dim fenster As Form = Nothing
         b.Fenster = Sub(f)
@@ -28,8 +31,6 @@ Module EMailTests
     End Function
 
     Public Sub Test_eMail_aus_dem_Menue_sendet_den_Anhang()
-        Dim anhang As String = Path.Combine(Geraet, "anhang.txt")
-        Schreiben(anhang, "Anhang")
         Dim server As New ProcessStartInfo("/usr/bin/python3", "-u -m aiosmtpd -n -l 127.0.0.1:25")
         server.UseShellExecute = False
         server.RedirectStandardOutput = True
@@ -44,7 +45,7 @@ Module EMailTests
                     Threading.Thread.Sleep(100)
                 End Try
             Next
-            Dim b As Bedienung = Senden(anhang)
+            Dim b As Bedienung = Senden()
             Threading.Thread.Sleep(500)
             p.Kill()
             ausgabe = p.StandardOutput.ReadToEnd()
@@ -54,9 +55,7 @@ Module EMailTests
     End Sub
 
     Public Sub Test_eMail_ohne_Server_meldet_das_Problem()
-        Dim anhang As String = Path.Combine(Geraet, "anhang.txt")
-        Schreiben(anhang, "Anhang")
-        Dim b As Bedienung = Senden(anhang)
+        Dim b As Bedienung = Senden()
         Pruefen(b.Meldungen.Single().StartsWith("The following problem occurred when attempting to send your mail: "), String.Join("|", b.Meldungen))
     End Sub
 End Module

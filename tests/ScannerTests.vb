@@ -4,22 +4,17 @@
 ''' </summary>
 Module ScannerTests
     Private Function Lesen(ByVal b As Bedienung, Optional ByVal knopf As String = "cmdLesen") As Form
-        Dim haupt As New frmAuswahl
-        haupt.Show()
-        b.Klicken(haupt, knopf)
-        haupt.Close()
+        b.ImHauptfenster(knopf)
         Return b.Start
     End Function
 
-    Private Sub Ergebnisse_auf_Geraet()
-        AufGeraet("SBK_ERG\Ergebnisse\a.txt")
-        AufGeraet("SBK_ERG\Ergebnisse\b.txt")
-        AufGeraet("SBK_ERG\Ergebnisse\Kontrolle\k.txt")
-        AufGeraet("SBK_ERG\Bilder\p1.jpg")
-        AufGeraet("SBK_ERG\Unterschriften\u1.jpg")
-    End Sub
-
     Private ReadOnly Geraetedateien As String() = {"SBK_ERG\Ergebnisse\a.txt", "SBK_ERG\Ergebnisse\b.txt", "SBK_ERG\Ergebnisse\Kontrolle\k.txt", "SBK_ERG\Bilder\p1.jpg", "SBK_ERG\Unterschriften\u1.jpg"}
+
+    Private Sub Ergebnisse_auf_Geraet()
+        For Each datei As String In Geraetedateien
+            AufGeraet(datei)
+        Next
+    End Sub
 
     ''' <summary>Versions on the device, and in version_update.txt the new ones with the three program files.</summary>
     Private Sub Versionen(ByVal alt As Integer(), ByVal neu As Integer())
@@ -131,9 +126,7 @@ Module Kommandozeile
                         Console.WriteLine("MELDUNG " & text)
                         Return DialogResult.OK
                     End Function
-        Dim haupt As New frmAuswahl
-        haupt.Show()
-        b.Klicken(haupt, "cmdLesen")
+        b.ImHauptfenster("cmdLesen")
         Return 0
     End Function
 
@@ -156,23 +149,28 @@ Module Kommandozeile
         Return ordner.Replace("/"c, "\"c) & "\"
     End Function
 
+    ''' <summary>The PC folders of a command-line case, beside the device folder.</summary>
+    Private ReadOnly Property Basis As String
+        Get
+            Return Path.Combine(Geraet, "..", Path.GetFileName(Geraet) & "-pc")
+        End Get
+    End Property
+
     Public Sub Test_Kommandozeile_true_importiert_in_die_angegebenen_Ordner()
-        Dim basis As String = Path.Combine(Geraet, "..", Path.GetFileName(Geraet) & "-pc")
-        Directory.CreateDirectory(Path.Combine(basis, "Erg"))
-        Directory.CreateDirectory(Path.Combine(basis, "Scanner_Setup"))
+        Directory.CreateDirectory(Path.Combine(Basis, "Erg"))
+        Directory.CreateDirectory(Path.Combine(Basis, "Scanner_Setup"))
         AufGeraet("SBK_ERG\Ergebnisse\a.txt")
         AufGeraet("SBK_ERG\Version.txt", "12 \Programme\SBK\CameraNet.exe")
-        Dim ausgabe As String() = KindStarten(Argument(Path.Combine(basis, "Erg")), Argument(Path.Combine(basis, "Li")), "true")
+        Dim ausgabe As String() = KindStarten(Argument(Path.Combine(Basis, "Erg")), Argument(Path.Combine(Basis, "Li")), "true")
         Pruefen(ausgabe.Contains("TITEL Import"), String.Join("|", ausgabe))
-        Pruefen(File.Exists(Path.Combine(basis, "Erg", "a.txt")) AndAlso File.Exists(Path.Combine(basis, "Scanner_Setup", "Version.txt")), "Ordner der Kommandozeile nicht benutzt")
+        Pruefen(File.Exists(Path.Combine(Basis, "Erg", "a.txt")) AndAlso File.Exists(Path.Combine(Basis, "Scanner_Setup", "Version.txt")), "Ordner der Kommandozeile nicht benutzt")
         Pruefen(Directory.GetFiles(Ergebnisse).Length = 0, "Ordner neben dem Programm benutzt")
     End Sub
 
     Public Sub Test_Kommandozeile_false_sendet_die_Listen_des_angegebenen_Ordners()
-        Dim basis As String = Path.Combine(Geraet, "..", Path.GetFileName(Geraet) & "-pc")
-        Schreiben(Path.Combine(basis, "Li", "WM_fallegeb.txt"), "Stationen")
-        Directory.CreateDirectory(Path.Combine(basis, "Erg"))
-        Dim ausgabe As String() = KindStarten(Argument(Path.Combine(basis, "Erg")), Argument(Path.Combine(basis, "Li")), "false")
+        Schreiben(Path.Combine(Basis, "Li", "WM_fallegeb.txt"), "Stationen")
+        Directory.CreateDirectory(Path.Combine(Basis, "Erg"))
+        Dim ausgabe As String() = KindStarten(Argument(Path.Combine(Basis, "Erg")), Argument(Path.Combine(Basis, "Li")), "false")
         Pruefen(ausgabe.Contains("TITEL Import und Export"), String.Join("|", ausgabe))
         Pruefen(AufGeraetVorhanden("SBK_ERG\WM_fallegeb.txt"), "Liste nicht gesendet")
     End Sub

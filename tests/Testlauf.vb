@@ -103,6 +103,14 @@ Class Bedienung
         Ausfuehren(Sub() CType(Element(form, knopf), Button).PerformClick())
     End Sub
 
+    ''' <summary>Presses a button of a new main window, as the program shows it.</summary>
+    Sub ImHauptfenster(ByVal knopf As String)
+        Dim haupt As New frmAuswahl
+        haupt.Show()
+        Klicken(haupt, knopf)
+        haupt.Close()
+    End Sub
+
     Function Gemeldet(ByVal anfang As String) As Boolean
         Return Meldungen.Any(Function(m) m.StartsWith(anfang))
     End Function

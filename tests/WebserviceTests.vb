@@ -7,10 +7,7 @@ Module WebserviceTests
 
     Private Function Druecken(ByVal b As Bedienung, ByVal knopf As String) As String()
         If File.Exists(Protokoll) Then File.Delete(Protokoll)
-        Dim haupt As New frmAuswahl
-        haupt.Show()
-        b.Klicken(haupt, knopf)
-        haupt.Close()
+        b.ImHauptfenster(knopf)
         Return If(File.Exists(Protokoll), File.ReadAllLines(Protokoll), New String() {})
     End Function
 
