@@ -59,6 +59,7 @@ Public Class frmAuswahl
             ' Blocks until Webservice.exe exits, so the steps of the complete exchange run
             ' strictly one after another.
             Proc1.WaitForExit()
+            Proc1.Dispose()
         Catch ex As Exception
             ' Errors are shown here and not rethrown, so a failed export does not stop the later
             ' steps.

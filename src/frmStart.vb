@@ -170,9 +170,9 @@ Public Class frmStart
 
         Else
 
+            Dim device As New DeviceHandling
             Try
                 'Verbindung zum Scanner aufbauen
-                Dim device As New DeviceHandling
                 Dim bConnected As Boolean
                 bConnected = device.openConnection()
 
@@ -274,7 +274,6 @@ Public Class frmStart
                         MsgBox("Die Version der Kamera auf dem Scanner konnte nicht ermittelt werden. Das Programm auf dem Scanner wird aktualisiert." & Space(28))
                         Application.DoEvents()
                         BVersionsInfo_Kamera_Vorh = False
-                        bFehler = False
                     End If
 
                     'Programmversion des Programms TELTEZA-Blue holen
@@ -312,7 +311,6 @@ Public Class frmStart
                         End If
                     Else
                         BVersionsInfo_Blue_Vorh = False
-                        bFehler = False
 
                     End If
 
@@ -478,7 +476,7 @@ Public Class frmStart
                         'Listenexport
                         '************************************************************
                         If Not KeineListen Then
-                            If Not ListenExport(sPfadListenExport, UpdatePfad, _PfadFuerKamera) Then
+                            If Not ListenExport(sPfadListenExport, UpdatePfad, _PfadFuerKamera, device.getConnection()) Then
                                 bFehler = True
                             End If
                         End If
@@ -507,6 +505,7 @@ Public Class frmStart
                                "durchgeführt werden. Eine Snchronisation ist nicht möglich. " & _
                                " Schließen Sie das Programm W_SBK auf dem Scanner vollständig und wiederholen Sie den Vorgang.", vbCritical)
                         Application.DoEvents()
+                        device.closeConnection()
                     End If   'Programmupdate-Ende
 
                 Else
@@ -516,11 +515,12 @@ Public Class frmStart
                 End If
 
             Catch
-                ' An exception not handled in the steps above lands here with its message, and
-                ' every later step, including the disconnect, is skipped.
+                ' An exception not handled in the steps above lands here with its message; every
+                ' later step is skipped, and only the connection is closed.
                 MsgBox(Err.Description)
                 Application.DoEvents()
                 Err.Clear()
+                device.closeConnection()
             End Try
 
             If bLokal Then
@@ -605,7 +605,7 @@ Freigeben:
     ''' </summary>
     Public Sub UhrzeitSetzen(ByVal _cDatum As String, ByVal _cZeit As String)
 
-        Dim nVerschiebungStunden = Date.Now.ToUniversalTime.Hour - Date.Now.Hour
+        Dim nVerschiebungStunden = -TimeZoneInfo.Local.GetUtcOffset(Date.Now).Hours
         Dim dDatumAuswahl As Date
         Dim oReg As New CERegistry
 
@@ -620,14 +620,16 @@ Freigeben:
 
 
     ''' <summary>
-    ''' Copies every file in the list folder to the device, overwriting. W_SBK.exe and CameraNet.exe
-    ''' go to SBK_ERG\Programm\, all others to SBK_ERG\. Returns True only when WM_fallegeb.txt was
-    ''' among them, so an empty folder returns False with the station-data message. An exception
+    ''' Copies every file in the list folder to the device through cRapi, Anfang's open connection,
+    ''' overwriting. W_SBK.exe and CameraNet.exe go to SBK_ERG\Programm\, all others to SBK_ERG\.
+    ''' Returns True only when WM_fallegeb.txt was among them, so an empty folder returns False with
+    ''' the station-data message, and a missing one with the missing-lists message. An exception
     ''' copying any other file is not caught here and reaches the caller.
     ''' </summary>
     Public Function ListenExport(ByVal sQuellpfad As String, _
                          ByVal ProgOrdnerScanner As String, _
-                         ByVal SPfadKamera As String) As Boolean
+                         ByVal SPfadKamera As String, _
+                         ByVal cRapi As Communication.RAPI) As Boolean
         '---------------------------------------------------------------------
         'Listenexport auf das Geraet
         '---------------------------------------------------------------------
@@ -647,11 +649,11 @@ Freigeben:
         spath = ""
         ListenErzeugung = False
 
-        RaPi = New OpenNETCF.Desktop.Communication.RAPI
+        RaPi = cRapi
 
         If Microsoft.VisualBasic.Left(sQuellpfad, 6) = "file:\" Then sQuellpfad = Microsoft.VisualBasic.Right(sQuellpfad, Len(sQuellpfad) - 6)
 
-        sServerFiles = System.IO.Directory.GetFiles(sQuellpfad)
+        If System.IO.Directory.Exists(sQuellpfad) Then sServerFiles = System.IO.Directory.GetFiles(sQuellpfad)
 
         If Not IsNothing(sServerFiles) Then
             ' --die Files auswaehlen
@@ -846,8 +848,8 @@ Freigeben:
             Else
                 If Not BVersionsInfo_SBK_Vorh Then
                     Try
-                        SBKUpAusfuehren = True
                         cRapi.CopyFileToDevice(sUpdatePfad & "W_SBK.exe", "\SBK_ERG\SBK\W_SBK.exe", True)
+                        SBKUpAusfuehren = True
                     Catch ex7 As Exception
                         MsgBox(ex7.Message)
                         Application.DoEvents()
@@ -962,7 +964,7 @@ Freigeben:
                     End If
                 Else
                     chUpdate.CheckState = CheckState.Checked
-                    KameraUpdateAusfuehren = False
+                    BlueUpdateAusfuehren = False
                 End If
             End If
         End If
@@ -1007,6 +1009,7 @@ Freigeben:
                 Versiontxt.Close()
             End If
         Catch
+            If Not IsNothing(Versiontxt) Then Versiontxt.Close()
             sVErsion_SBK = ""
             sVErsion_Kamera = ""
             SVErsion_Blue = ""
@@ -1040,6 +1043,7 @@ Freigeben:
             End If
 
         Catch
+            If Not IsNothing(Versiontxt) Then Versiontxt.Close()
             sVErsion = ""
             sPfadFuerKamera = ""
         End Try

@@ -52,7 +52,7 @@ Module ScannerTests
         Dim b As New Bedienung
         Dim start As Form = Lesen(b, "cmdListen")
         Pruefen(AufGeraetVorhanden("SBK_ERG\WM_fallegeb.txt") AndAlso AufGeraetVorhanden("SBK_ERG\WM_touren.txt"), "Listen nicht auf dem Gerät")
-        Pruefen(Angehakt(start, "chListen"), "chListen")
+        Pruefen(Angehakt(start, "chListen") AndAlso Angehakt(start, "chTrennen"), "chListen, chTrennen")
         Pruefen(Not b.Gemeldet("Achtung! Die Stationsdaten fehlen."), "Stationsdaten-Warnung trotz WM_fallegeb.txt")
     End Sub
 

@@ -110,10 +110,10 @@ Namespace OpenNETCF.Desktop.Communication
 
         ''' <summary>
         ''' A device path onto the folder: a leading "\" is dropped, each "\" part is a folder,
-        ''' and names match whatever their case, as on the device.
+        ''' and names match whatever their case, as on the device. Only a connected RAPI reaches it.
         ''' </summary>
         Private Function PcPfad(ByVal geraetePfad As String) As String
-            If Not DevicePresent Then Throw New IOException("Kein Gerät verbunden.")
+            If Not _Connected Then Throw New IOException("Keine Verbindung zum Gerät.")
             Dim pfad As String = Geraeteordner
             For Each teil As String In geraetePfad.Split("\"c)
                 If teil = "" Then Continue For
