@@ -620,7 +620,7 @@ Freigeben:
 
 
     ''' <summary>
-    ''' Copies every file in the list folder to the device through cRapi, Anfang's open connection,
+    ''' Copies every file in the list folder to the device through RaPi, Anfang's open connection,
     ''' overwriting. W_SBK.exe and CameraNet.exe go to SBK_ERG\Programm\, all others to SBK_ERG\.
     ''' Returns True only when WM_fallegeb.txt was among them, so an empty folder returns False with
     ''' the station-data message, and a missing one with the missing-lists message. An exception
@@ -629,7 +629,7 @@ Freigeben:
     Public Function ListenExport(ByVal sQuellpfad As String, _
                          ByVal ProgOrdnerScanner As String, _
                          ByVal SPfadKamera As String, _
-                         ByVal cRapi As Communication.RAPI) As Boolean
+                         ByVal RaPi As Communication.RAPI) As Boolean
         '---------------------------------------------------------------------
         'Listenexport auf das Geraet
         '---------------------------------------------------------------------
@@ -638,7 +638,6 @@ Freigeben:
         'Rueckgabewerte:   True / False   --> Transfer erfolgreich ?
         '*************************************************************************
         Dim sServerFiles() As String
-        Dim RaPi As OpenNETCF.Desktop.Communication.RAPI
         Dim Position As Object
         Dim iModul As Integer = 0
         Dim spath As String
@@ -648,8 +647,6 @@ Freigeben:
 
         spath = ""
         ListenErzeugung = False
-
-        RaPi = cRapi
 
         If Microsoft.VisualBasic.Left(sQuellpfad, 6) = "file:\" Then sQuellpfad = Microsoft.VisualBasic.Right(sQuellpfad, Len(sQuellpfad) - 6)
 
