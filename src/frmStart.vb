@@ -191,12 +191,12 @@ Public Class frmStart
                     Dim filesServer As New FileHandling
                     'Programmversion des SBK-Programms holen
                     '*****************************************
-                    Dim cust As OpenNETCF.Desktop.Communication.FileList
-                    cust = filesServer.searchFilesOnDeviceVersionSBK(device.getConnection())
+                    Dim fList As OpenNETCF.Desktop.Communication.FileList
+                    fList = filesServer.searchFilesOnDeviceVersionSBK(device.getConnection())
                     iFileAnzahl = 0
-                    If Not IsNothing(cust) Then
-                        If cust.Count > 0 Then
-                            iFileAnzahl = cust.Count
+                    If Not IsNothing(fList) Then
+                        If fList.Count > 0 Then
+                            iFileAnzahl = fList.Count
 
                             'Version W_SBK vom Scanner kopieren
                             'SLashes vor Pfad loeschen
@@ -209,7 +209,7 @@ Public Class frmStart
                                 ' BVersionsInfo_SBK_Vorh, not on the file. So when this copy
                                 ' fails, W_SBK is sent without a comparison, even if an older
                                 ' Version.txt is still in the folder.
-                                If Not filesServer.copieFileVersionen(device.getConnection(), cust, SScannerUpdatePfad, "Version.txt") Then
+                                If Not filesServer.copieFileVersionen(device.getConnection(), fList, SScannerUpdatePfad, "Version.txt") Then
                                     MsgBox("Die Version des Programms W_SBK auf dem Scanner konnte nicht ermittelt werden. Das Programm auf dem Scanner wird aktualisiert.")
                                     Application.DoEvents()
                                     bFehler = True
@@ -242,14 +242,14 @@ Public Class frmStart
 
                     'Programmversion des Gerätetreibers Kamera holen
                     '************************************************
-                    cust = filesServer.searchFilesOnDeviceVersionKamera(device.getConnection())
+                    fList = filesServer.searchFilesOnDeviceVersionKamera(device.getConnection())
                     iFileAnzahl = 0
-                    If Not IsNothing(cust) Then
-                        If cust.Count > 0 Then
-                            iFileAnzahl = cust.Count
+                    If Not IsNothing(fList) Then
+                        If fList.Count > 0 Then
+                            iFileAnzahl = fList.Count
                             'Version Kamera vom Scanner kopieren
                             Try
-                                If Not filesServer.copieFileVersionen(device.getConnection(), cust, SScannerUpdatePfad, "Version_Kamera.txt") Then
+                                If Not filesServer.copieFileVersionen(device.getConnection(), fList, SScannerUpdatePfad, "Version_Kamera.txt") Then
                                     MsgBox("Die Version der Kamera auf dem Scanner konnte nicht ermittelt werden. Das Programm auf dem Scanner wird aktualisiert.")
                                     Application.DoEvents()
                                     BVersionsInfo_Kamera_Vorh = False
@@ -278,17 +278,17 @@ Public Class frmStart
 
                     'Programmversion des Programms TELTEZA-Blue holen
                     '************************************************
-                    cust = filesServer.searchFilesOnDeviceVersionBlue(device.getConnection())
+                    fList = filesServer.searchFilesOnDeviceVersionBlue(device.getConnection())
                     iFileAnzahl = 0
-                    If Not IsNothing(cust) Then
-                        If cust.Count > 0 Then
-                            iFileAnzahl = cust.Count
+                    If Not IsNothing(fList) Then
+                        If fList.Count > 0 Then
+                            iFileAnzahl = fList.Count
                             'Version TELTEZA_Blue vom Scanner kopieren
                             'Slashes vor Pfad loeschen
                             Try
                                 If Microsoft.VisualBasic.Left(SScannerUpdatePfad, 6) = "file:\" Then SScannerUpdatePfad = Microsoft.VisualBasic.Right(SScannerUpdatePfad, Len(SScannerUpdatePfad) - 6)
 
-                                If Not filesServer.copieFileVersionen(device.getConnection(), cust, SScannerUpdatePfad, "Blue.txt") Then
+                                If Not filesServer.copieFileVersionen(device.getConnection(), fList, SScannerUpdatePfad, "Blue.txt") Then
                                     MsgBox("Die Version des Programms TELTEZA_Blue auf dem Scanner konnte nicht ermittelt werden.")
                                     Application.DoEvents()
                                     bFehler = True
@@ -323,11 +323,11 @@ Public Class frmStart
                         'Nachrichten, Ergebnisdatei, Bilder und Unterschriften auf den Computer transferieren
                         '***************************************************************************
                         ''------------------------ Ergebnisse auf den Computer kopieren
-                        cust = filesServer.searchFilesOnDeviceErgebnisse(device.getConnection())
+                        fList = filesServer.searchFilesOnDeviceErgebnisse(device.getConnection())
                         iFileAnzahl = 0   'moeliche Referenz
 
-                        If Not IsNothing(cust) Then
-                            If cust.Count > 0 Then
+                        If Not IsNothing(fList) Then
+                            If fList.Count > 0 Then
                                 ' The question is asked once, and only when result files exist.
                                 ' The answer governs deleting results, the Kontrolle folder,
                                 ' photos and signatures. With no result files, bLoeschen keeps its
@@ -340,7 +340,7 @@ Public Class frmStart
                                 Else
                                     bLoeschen = False
                                 End If
-                                iFileAnzahl = cust.Count  'moegliche Referenz
+                                iFileAnzahl = fList.Count  'moegliche Referenz
 
                                 'Ergebnisse "txt" kopieren
                                 Try
@@ -348,7 +348,7 @@ Public Class frmStart
                                     ' every one of them on the PC. Only the files in this
                                     ' enumerated list are deleted, so results written on the
                                     ' device after the enumeration are kept.
-                                    If Not filesServer.copieFileErgebnisse(device.getConnection(), cust, sPfadErnergebnisExport) Then
+                                    If Not filesServer.copieFileErgebnisse(device.getConnection(), fList, sPfadErnergebnisExport) Then
                                         MsgBox("Die Ergebnisdatei konnte nicht auf den PC kopiert werden.")
                                         Application.DoEvents()
                                         bFehler = True
@@ -358,7 +358,7 @@ Public Class frmStart
                                         Application.DoEvents()
                                         If iMeldungScannerLeeren = MsgBoxResult.Yes Then
                                             bLoeschen = True
-                                            filesServer.deleteFileFromDevice(device.getConnection(), cust, "SBK_ERG\Ergebnisse\")
+                                            filesServer.deleteFileFromDevice(device.getConnection(), fList, "SBK_ERG\Ergebnisse\")
                                             chLoeschen.CheckState = CheckState.Checked
                                             Application.DoEvents()
                                         Else
@@ -367,10 +367,10 @@ Public Class frmStart
                                     End If
                                     'Scanner leeren  Kontrolldirektory
                                     If bLoeschen Then
-                                        cust = filesServer.searchFilesOnDeviceKontrolle(device.getConnection())
-                                        If Not IsNothing(cust) Then
+                                        fList = filesServer.searchFilesOnDeviceKontrolle(device.getConnection())
+                                        If Not IsNothing(fList) Then
                                             Try
-                                                filesServer.deleteFileFromDevice(device.getConnection(), cust, "SBK_ERG\Ergebnisse\Kontrolle\")
+                                                filesServer.deleteFileFromDevice(device.getConnection(), fList, "SBK_ERG\Ergebnisse\Kontrolle\")
                                             Catch
                                                 MsgBox("Die Daten auf dem Gerärt im Ordner SBK_ERG\Ergebnisse\Kontrolle\ konnten nicht gelöscht werden.")
                                                 Application.DoEvents()
@@ -400,16 +400,16 @@ Public Class frmStart
 
                         '------------------------------ Bilder auf den Computer kopieren
                         iFileAnzahl = 0
-                        cust = filesServer.searchFilesOnDeviceBilder(device.getConnection())
-                        If Not IsNothing(cust) Then
-                            If cust.Count > 0 Then
+                        fList = filesServer.searchFilesOnDeviceBilder(device.getConnection())
+                        If Not IsNothing(fList) Then
+                            If fList.Count > 0 Then
                                 ' Photos and signatures are copied into the same folder as the
                                 ' results with overwrite on, so a file whose name already exists
                                 ' there is replaced.
-                                iFileAnzahl = cust.Count  'eigentliche Referenz für Anzahl der Ergebnisdateien
+                                iFileAnzahl = fList.Count  'eigentliche Referenz für Anzahl der Ergebnisdateien
                                 'Bilder "jpg" kopieren
                                 Try
-                                    If Not filesServer.copieFileBilder(device.getConnection(), cust, sPfadErnergebnisExport) Then
+                                    If Not filesServer.copieFileBilder(device.getConnection(), fList, sPfadErnergebnisExport) Then
                                         MsgBox("Die Bilder konnten nicht auf den PC kopiert werden.")
                                         Application.DoEvents()
                                     Else
@@ -418,7 +418,7 @@ Public Class frmStart
                                         Application.DoEvents()
 
                                         If bLoeschen = True Then
-                                            filesServer.deleteFileFromDevice(device.getConnection(), cust, "SBK_ERG\Bilder\")
+                                            filesServer.deleteFileFromDevice(device.getConnection(), fList, "SBK_ERG\Bilder\")
                                             chLoeschBilder.CheckState = CheckState.Checked
                                             Application.DoEvents()
                                         End If
@@ -439,13 +439,13 @@ Public Class frmStart
 
                         '------------------------------ Unterschriftsbilder auf den Computer kopieren
                         iFileAnzahl = 0
-                        cust = filesServer.searchFilesOnDeviceUnterschriften(device.getConnection())
-                        If Not IsNothing(cust) Then
-                            If cust.Count > 0 Then
-                                iFileAnzahl = cust.Count    'eigentliche Referenz für die Ergebnisdateien
+                        fList = filesServer.searchFilesOnDeviceUnterschriften(device.getConnection())
+                        If Not IsNothing(fList) Then
+                            If fList.Count > 0 Then
+                                iFileAnzahl = fList.Count    'eigentliche Referenz für die Ergebnisdateien
                                 'Unterschriften "jpg" kopieren
                                 Try
-                                    If Not filesServer.copieFileUnterschriften(device.getConnection(), cust, sPfadErnergebnisExport) Then
+                                    If Not filesServer.copieFileUnterschriften(device.getConnection(), fList, sPfadErnergebnisExport) Then
                                         MsgBox("Die Unterschriften konnten nicht auf den PC kopiert werden.")
                                         Application.DoEvents()
                                     Else
@@ -454,7 +454,7 @@ Public Class frmStart
                                         Application.DoEvents()
 
                                         If bLoeschen = True Then
-                                            filesServer.deleteFileFromDevice(device.getConnection(), cust, "SBK_ERG\Unterschriften\")
+                                            filesServer.deleteFileFromDevice(device.getConnection(), fList, "SBK_ERG\Unterschriften\")
                                             chLoeschUnterschriften.CheckState = CheckState.Checked
                                             Application.DoEvents()
                                         End If
@@ -1249,44 +1249,30 @@ Freigeben:
         ''' </summary>
         Public Function searchFilesOnDeviceKontrolle(ByVal r As RAPI) As OpenNETCF.Desktop.Communication.FileList
 
-            Dim cust As OpenNETCF.Desktop.Communication.FileList
-            cust = r.EnumFiles("SBK_ERG\Ergebnisse\Kontrolle\*.txt")
-            Return cust
+            Return r.EnumFiles("SBK_ERG\Ergebnisse\Kontrolle\*.txt")
         End Function
         Public Function searchFilesOnDeviceErgebnisse(ByVal r As RAPI) As OpenNETCF.Desktop.Communication.FileList
 
-            Dim cust As OpenNETCF.Desktop.Communication.FileList
-            cust = r.EnumFiles("SBK_ERG\Ergebnisse\*.txt")
-            Return cust
+            Return r.EnumFiles("SBK_ERG\Ergebnisse\*.txt")
         End Function
         Public Function searchFilesOnDeviceBilder(ByVal r As RAPI) As OpenNETCF.Desktop.Communication.FileList
-            Dim cust As OpenNETCF.Desktop.Communication.FileList
-            cust = r.EnumFiles("SBK_ERG\Bilder\*.jpg")
-            Return cust
+            Return r.EnumFiles("SBK_ERG\Bilder\*.jpg")
         End Function
         ''' <summary>
         ''' The version searches use an exact file name as the pattern, so the list holds at most
         ''' that one file.
         ''' </summary>
         Public Function searchFilesOnDeviceVersionSBK(ByVal r As RAPI) As OpenNETCF.Desktop.Communication.FileList
-            Dim cust As OpenNETCF.Desktop.Communication.FileList
-            cust = r.EnumFiles("SBK_ERG\Version.txt")
-            Return cust
+            Return r.EnumFiles("SBK_ERG\Version.txt")
         End Function
         Public Function searchFilesOnDeviceVersionBlue(ByVal r As RAPI) As OpenNETCF.Desktop.Communication.FileList
-            Dim cust As OpenNETCF.Desktop.Communication.FileList
-            cust = r.EnumFiles("SBK_ERG\Blue.txt")
-            Return cust
+            Return r.EnumFiles("SBK_ERG\Blue.txt")
         End Function
         Public Function searchFilesOnDeviceVersionKamera(ByVal r As RAPI) As OpenNETCF.Desktop.Communication.FileList
-            Dim cust As OpenNETCF.Desktop.Communication.FileList
-            cust = r.EnumFiles("SBK_ERG\Version_Kamera.txt")
-            Return cust
+            Return r.EnumFiles("SBK_ERG\Version_Kamera.txt")
         End Function
         Public Function searchFilesOnDeviceUnterschriften(ByVal r As RAPI) As OpenNETCF.Desktop.Communication.FileList
-            Dim cust As OpenNETCF.Desktop.Communication.FileList
-            cust = r.EnumFiles("SBK_ERG\Unterschriften\*.jpg")
-            Return cust
+            Return r.EnumFiles("SBK_ERG\Unterschriften\*.jpg")
         End Function
 
         ''' <summary>
