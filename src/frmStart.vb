@@ -44,7 +44,7 @@ Public Class frmStart
         Dim aCmdLineArgs() As String
         Dim UpdatePfad As String = ""
         Dim spath As String = ""
-        Dim Sprogramm As String = ""
+        Dim sLetzterOrdner As String = ""
         Dim _PfadFuerKamera As String = ""
         Dim bProgrammUpdateAusgefuehrt As Boolean = False
         Dim bKameraUpdateAusgefuehrt As Boolean = False
@@ -127,9 +127,9 @@ Public Class frmStart
                     spath = sPfadErnergebnisExport
                     'Letzen Ordner abschneiden, wg. Updatekopie
                     spath = Microsoft.VisualBasic.Left(spath, Len(spath) - 1)
-                    Dim aTest As Object = Split(spath, "\")
-                    Sprogramm = aTest(UBound(aTest))
-                    spath = Microsoft.VisualBasic.Left(spath, Len(spath) - Len(Sprogramm))
+                    Dim aOrdner As Object = Split(spath, "\")
+                    sLetzterOrdner = aOrdner(UBound(aOrdner))
+                    spath = Microsoft.VisualBasic.Left(spath, Len(spath) - Len(sLetzterOrdner))
                     SScannerUpdatePfad = spath & "Scanner_Setup\"
                     If aCmdLineArgs(2) <> "" Then
                         sPfadListenExport = aCmdLineArgs(2).ToString
@@ -552,7 +552,7 @@ Freigeben:
         Dim sNeusteVersionTemp As String
         Dim iScnNr As Integer = 0
         Dim iScnPassendeNummer As Integer = 0
-        Dim iscannernummerobjekt(1) As Object
+        Dim Zeilenteile(1) As Object
         Dim b_VErsion As Boolean = True
 
         If System.IO.File.Exists(sVersionPruefung) Then
@@ -560,9 +560,9 @@ Freigeben:
             Do While 1 = 1
                 sVersionPruefungTemp = Versiontxt.ReadLine
                 If IsNothing(sVersionPruefungTemp) Then Exit Do
-                iscannernummerobjekt = Split(sVersionPruefungTemp, " ")
+                Zeilenteile = Split(sVersionPruefungTemp, " ")
 
-                iScnNr = CInt(Val(iscannernummerobjekt(0)))
+                iScnNr = CInt(Val(Zeilenteile(0)))
             Loop
             Versiontxt.Close()
         Else
@@ -575,9 +575,9 @@ Freigeben:
                 sNeusteVersionTemp = NeusteVersiontxt.ReadLine
                 If IsNothing(sNeusteVersionTemp) Then Exit Do
 
-                iscannernummerobjekt = Split(sNeusteVersionTemp, ChrW(9))
-                If iscannernummerobjekt(0) = "W_SBK" Then
-                    iScnPassendeNummer = CInt(Val(iscannernummerobjekt(1)))
+                Zeilenteile = Split(sNeusteVersionTemp, ChrW(9))
+                If Zeilenteile(0) = "W_SBK" Then
+                    iScnPassendeNummer = CInt(Val(Zeilenteile(1)))
                     Exit Do
                 End If
             Loop
@@ -638,10 +638,10 @@ Freigeben:
         'Rueckgabewerte:   True / False   --> Transfer erfolgreich ?
         '*************************************************************************
         Dim sServerFiles() As String
-        Dim Position As Object
+        Dim Pfadteile As Object
         Dim iModul As Integer = 0
         Dim spath As String
-        Dim Verzeichnis As String
+        Dim Dateiname As String
         Dim ListenErzeugung As Boolean
 
 
@@ -657,29 +657,29 @@ Freigeben:
             For Each spath In sServerFiles
                 ' The last backslash-separated part of the full path is the bare file name, which
                 ' picks the target folder. A "/" counts as a "\", as Mono gives paths.
-                Position = Split(Replace(spath, "/", "\"), "\")
-                Verzeichnis = Position(UBound(Position))
+                Pfadteile = Split(Replace(spath, "/", "\"), "\")
+                Dateiname = Pfadteile(UBound(Pfadteile))
 
-                If Verzeichnis = "W_SBK.exe" Then
+                If Dateiname = "W_SBK.exe" Then
                     Try
-                        RaPi.CopyFileToDevice(spath, "SBK_ERG\Programm\" & Verzeichnis, True)
+                        RaPi.CopyFileToDevice(spath, "SBK_ERG\Programm\" & Dateiname, True)
                     Catch ex As Exception
                         MsgBox(ex.Message)
                         Application.DoEvents()
                     End Try
 
-                ElseIf Verzeichnis = "CameraNet.exe" Then
+                ElseIf Dateiname = "CameraNet.exe" Then
                     Try
-                        RaPi.CopyFileToDevice(spath, "SBK_ERG\Programm\" & Verzeichnis, True)
+                        RaPi.CopyFileToDevice(spath, "SBK_ERG\Programm\" & Dateiname, True)
                     Catch ex As Exception
                         MsgBox(ex.Message)
                         Application.DoEvents()
                     End Try
                 Else
-                    RaPi.CopyFileToDevice(spath, "SBK_ERG\" & Verzeichnis, True)
+                    RaPi.CopyFileToDevice(spath, "SBK_ERG\" & Dateiname, True)
                 End If
 
-                If Verzeichnis = "WM_fallegeb.txt" Then ListenErzeugung = True
+                If Dateiname = "WM_fallegeb.txt" Then ListenErzeugung = True
             Next
 
             ' chListen is ticked before the WM_fallegeb.txt check, so it is also ticked when the
@@ -976,7 +976,7 @@ Freigeben:
         Dim Versiontxt As System.IO.StreamReader
         Dim sVersionTemp As String
         Dim iZeile As Integer = 0
-        Dim iVersionen As Object
+        Dim Zeilenteile As Object
         Try
             If System.IO.File.Exists(SScannerUpdatePfad & "version_update.txt") Then
                 'DIe zweite Zeile in der Datei enthält die Programmversion W_SBK_Kamera für den Scannertreiber  
@@ -985,19 +985,19 @@ Freigeben:
                     sVersionTemp = Versiontxt.ReadLine
                     If iZeile = 0 Then
                         sVErsion_SBK = sVersionTemp
-                        iVersionen = Split(sVErsion_SBK, ChrW(9))
-                        sVErsion_SBK = iVersionen(1)
+                        Zeilenteile = Split(sVErsion_SBK, ChrW(9))
+                        sVErsion_SBK = Zeilenteile(1)
                     ElseIf iZeile = 1 Then
                         sVErsion_Kamera = sVersionTemp
                         If Not IsNothing(sVErsion_Kamera) Then
-                            iVersionen = Split(sVErsion_Kamera, ChrW(9))
-                            sVErsion_Kamera = iVersionen(1)
+                            Zeilenteile = Split(sVErsion_Kamera, ChrW(9))
+                            sVErsion_Kamera = Zeilenteile(1)
                         End If
                     ElseIf iZeile = 2 Then
                         SVErsion_Blue = sVersionTemp
                         If Not IsNothing(SVErsion_Blue) Then
-                            iVersionen = Split(SVErsion_Blue, ChrW(9))
-                            SVErsion_Blue = iVersionen(1)
+                            Zeilenteile = Split(SVErsion_Blue, ChrW(9))
+                            SVErsion_Blue = Zeilenteile(1)
                         End If
                     End If
                     If IsNothing(sVersionTemp) Then Exit Do
@@ -1024,7 +1024,7 @@ Freigeben:
                                      ByRef sPfadFuerKamera As String)
         Dim Versiontxt As System.IO.StreamReader
         Dim sVersionTemp As String
-        Dim PostitonArray As Object
+        Dim Zeilenteile As Object
 
         Try   '20.12.2012
             If System.IO.File.Exists(SScannerUpdatePfad & "Version.txt") Then
@@ -1032,9 +1032,9 @@ Freigeben:
                 Do While 1 = 1
                     sVersionTemp = Versiontxt.ReadLine
                     If IsNothing(sVersionTemp) Then Exit Do
-                    PostitonArray = Split(sVersionTemp, " ")
-                    sVErsion = PostitonArray(0)
-                    sPfadFuerKamera = PostitonArray(1)
+                    Zeilenteile = Split(sVersionTemp, " ")
+                    sVErsion = Zeilenteile(0)
+                    sPfadFuerKamera = Zeilenteile(1)
                 Loop
                 Versiontxt.Close()
             End If
