@@ -123,7 +123,7 @@ Public Class frmStart
                 ' "Ergebnisse", which gives "C:\Daten\" and so "C:\Daten\Scanner_Setup\". Without
                 ' the trailing "\", the last letter of the folder name would be cut instead.
                 If aCmdLineArgs(1) <> "" Then
-                    sPfadErnergebnisExport = aCmdLineArgs(1).ToString
+                    sPfadErnergebnisExport = aCmdLineArgs(1)
                     spath = sPfadErnergebnisExport
                     'Letzen Ordner abschneiden, wg. Updatekopie
                     spath = Microsoft.VisualBasic.Left(spath, Len(spath) - 1)
@@ -132,7 +132,7 @@ Public Class frmStart
                     spath = Microsoft.VisualBasic.Left(spath, Len(spath) - Len(sLetzterOrdner))
                     SScannerUpdatePfad = spath & "Scanner_Setup\"
                     If aCmdLineArgs(2) <> "" Then
-                        sPfadListenExport = aCmdLineArgs(2).ToString
+                        sPfadListenExport = aCmdLineArgs(2)
                     Else
                         bAbbruch = True
                     End If
@@ -575,7 +575,7 @@ Freigeben:
                 sNeusteVersionTemp = NeusteVersiontxt.ReadLine
                 If IsNothing(sNeusteVersionTemp) Then Exit Do
 
-                Zeilenteile = Split(sNeusteVersionTemp, ChrW(9))
+                Zeilenteile = Split(sNeusteVersionTemp, vbTab)
                 If Zeilenteile(0) = "W_SBK" Then
                     iScnPassendeNummer = CInt(Val(Zeilenteile(1)))
                     Exit Do
@@ -612,7 +612,7 @@ Freigeben:
         'Datum setzen aus angegebener Zeit
         dDatumAuswahl = Convert.ToDateTime(_cDatum)
         'Uhrzeit setzen aus angegebener Zeit
-        dDatumAuswahl = dDatumAuswahl.AddHours(Convert.ToDouble(_cZeit.Substring(0, 2)) + Convert.ToDouble(nVerschiebungStunden))
+        dDatumAuswahl = dDatumAuswahl.AddHours(Convert.ToDouble(_cZeit.Substring(0, 2)) + nVerschiebungStunden)
         dDatumAuswahl = dDatumAuswahl.AddMinutes(Convert.ToDouble(_cZeit.Substring(3, 2)))
         dDatumAuswahl = dDatumAuswahl.AddSeconds(Convert.ToDouble(_cZeit.Substring(6, 2)))
 
@@ -639,7 +639,6 @@ Freigeben:
         '*************************************************************************
         Dim sServerFiles() As String
         Dim Pfadteile As Object
-        Dim iModul As Integer = 0
         Dim spath As String
         Dim Dateiname As String
         Dim ListenErzeugung As Boolean
@@ -744,13 +743,9 @@ Freigeben:
         Dim sVErsion_SBK As String = ""
         Dim sVErsion_Kamera As String = ""
         Dim sVErsion_Blue As String = ""
-        Dim sNeueVertsionFileKommManu As String = ""
         Dim sNeueVertsionSBK As String = ""
         Dim sNeueVertsionBlue As String = ""
-        Dim sNeueVersionFileConPort As String = ""
         Dim sneueVersionKamera As String = ""
-        Dim b_Ret As Boolean = True
-        Dim b_Fehler As Boolean = False
 
 
         ' SPfadKamera is refilled by VersionSBK_Ermitteln from the copied Version.txt. If that
@@ -822,19 +817,16 @@ Freigeben:
                             chUpdate.CheckState = CheckState.Checked
                             Exit Do
                         Catch ex7 As Exception
-                            ' The style adds up to 16 + 1 + 4 = 21. Its button part, 1 + 4 = 5, is
-                            ' the retry/cancel set, so the only answers are Retry and Cancel.
                             ' Retry repeats the whole copy block. Cancel makes the method return
                             ' False, and Anfang then skips every data transfer.
                             iMeldungProgUpBeenden = MsgBox("Bitte schließen Sie das Programm W_SBK" & _
                                                            " auf dem Scanner vollständig und" & _
-                                                           " klcicken anschließend auf 'Wiederholen'", MsgBoxStyle.Critical + MsgBoxStyle.OkCancel + MsgBoxStyle.YesNo)
+                                                           " klcicken anschließend auf 'Wiederholen'", MsgBoxStyle.Critical + MsgBoxStyle.RetryCancel)
                             Application.DoEvents()
                             If iMeldungProgUpBeenden = MsgBoxResult.Retry Then
                                 Continue Do
                             Else
-                                b_Ret = False   '20.12.2012
-                                Return b_Ret
+                                Return False   '20.12.2012
                             End If
 
                         End Try
@@ -966,7 +958,7 @@ Freigeben:
             End If
         End If
 
-        Return b_Ret
+        Return True
 
     End Function
 
@@ -985,18 +977,18 @@ Freigeben:
                     sVersionTemp = Versiontxt.ReadLine
                     If iZeile = 0 Then
                         sVErsion_SBK = sVersionTemp
-                        Zeilenteile = Split(sVErsion_SBK, ChrW(9))
+                        Zeilenteile = Split(sVErsion_SBK, vbTab)
                         sVErsion_SBK = Zeilenteile(1)
                     ElseIf iZeile = 1 Then
                         sVErsion_Kamera = sVersionTemp
                         If Not IsNothing(sVErsion_Kamera) Then
-                            Zeilenteile = Split(sVErsion_Kamera, ChrW(9))
+                            Zeilenteile = Split(sVErsion_Kamera, vbTab)
                             sVErsion_Kamera = Zeilenteile(1)
                         End If
                     ElseIf iZeile = 2 Then
                         SVErsion_Blue = sVersionTemp
                         If Not IsNothing(SVErsion_Blue) Then
-                            Zeilenteile = Split(SVErsion_Blue, ChrW(9))
+                            Zeilenteile = Split(SVErsion_Blue, vbTab)
                             SVErsion_Blue = Zeilenteile(1)
                         End If
                     End If
@@ -1176,8 +1168,6 @@ Freigeben:
 
     Public Class DeviceHandling
         Private r As RAPI
-        Private test As ActiveSync
-        Private t As DateTime
         ''' <summary>
         ''' A new DeviceHandling has no RAPI yet, so this builds the connection. It returns False
         ''' when no device is present, and connects as a guest only. A connection error shows its
@@ -1287,13 +1277,13 @@ Freigeben:
             Dim sClientFile As String
             Dim sServerFile As String
             For iFileCount = 0 To fList.Count - 1 Step 1
-                sClientFile = "SBK_ERG\Ergebnisse\" & fList.Item(iFileCount).FileName.ToString
-                sServerFile = SErgebnisPfad & fList.Item(iFileCount).FileName.ToString
+                sClientFile = "SBK_ERG\Ergebnisse\" & fList.Item(iFileCount).FileName
+                sServerFile = SErgebnisPfad & fList.Item(iFileCount).FileName
                 If Microsoft.VisualBasic.Left(sServerFile, 6) = "file:\" Then sServerFile = Microsoft.VisualBasic.Right(sServerFile, Len(sServerFile) - 6)
                 r.CopyFileFromDevice(sServerFile, sClientFile, True)
                 Application.DoEvents()
                 If Microsoft.VisualBasic.Left(SErgebnisPfad, 6) = "file:\" Then SErgebnisPfad = Microsoft.VisualBasic.Right(SErgebnisPfad, Len(SErgebnisPfad) - 6)
-                If Not IO.File.Exists(SErgebnisPfad & fList.Item(iFileCount).FileName.ToString) Then
+                If Not IO.File.Exists(SErgebnisPfad & fList.Item(iFileCount).FileName) Then
                     bRetVal = False
                 End If
 
@@ -1312,11 +1302,11 @@ Freigeben:
             Dim sServerFile As String
 
             For iFileCount = 0 To fList.Count - 1 Step 1
-                sClientFile = "SBK_ERG\" & fList.Item(iFileCount).FileName.ToString
-                sServerFile = SErgebnisPfad & fList.Item(iFileCount).FileName.ToString
+                sClientFile = "SBK_ERG\" & fList.Item(iFileCount).FileName
+                sServerFile = SErgebnisPfad & fList.Item(iFileCount).FileName
                 r.CopyFileFromDevice(sServerFile, sClientFile, True)
                 Application.DoEvents()
-                If Not IO.File.Exists(SErgebnisPfad & fList.Item(iFileCount).FileName.ToString) Then
+                If Not IO.File.Exists(SErgebnisPfad & fList.Item(iFileCount).FileName) Then
                     bRetVal = False
                 End If
 
@@ -1334,11 +1324,11 @@ Freigeben:
             Dim sServerFile As String
 
             For iFileCount = 0 To fList.Count - 1 Step 1
-                sClientFile = "SBK_ERG\" & fList.Item(iFileCount).FileName.ToString
-                sServerFile = SErgebnisPfad & fList.Item(iFileCount).FileName.ToString
+                sClientFile = "SBK_ERG\" & fList.Item(iFileCount).FileName
+                sServerFile = SErgebnisPfad & fList.Item(iFileCount).FileName
                 r.CopyFileFromDevice(sServerFile, sClientFile, True)
                 Application.DoEvents()
-                If Not IO.File.Exists(SErgebnisPfad & fList.Item(iFileCount).FileName.ToString) Then
+                If Not IO.File.Exists(SErgebnisPfad & fList.Item(iFileCount).FileName) Then
                     bRetVal = False
                 End If
 
@@ -1352,12 +1342,12 @@ Freigeben:
             Dim sClientFile As String
             Dim sServerFile As String
             For iFileCount = 0 To fList.Count - 1 Step 1
-                sClientFile = "SBK_ERG\Bilder\" & fList.Item(iFileCount).FileName.ToString
+                sClientFile = "SBK_ERG\Bilder\" & fList.Item(iFileCount).FileName
                 If Microsoft.VisualBasic.Left(SErgebnisPfad, 6) = "file:\" Then SErgebnisPfad = Microsoft.VisualBasic.Right(SErgebnisPfad, Len(SErgebnisPfad) - 6)
-                sServerFile = SErgebnisPfad & fList.Item(iFileCount).FileName.ToString
+                sServerFile = SErgebnisPfad & fList.Item(iFileCount).FileName
                 r.CopyFileFromDevice(sServerFile, sClientFile, True)
                 Application.DoEvents()
-                If Not IO.File.Exists(SErgebnisPfad & fList.Item(iFileCount).FileName.ToString) Then
+                If Not IO.File.Exists(SErgebnisPfad & fList.Item(iFileCount).FileName) Then
                     bRetVal = False
                 End If
 
@@ -1377,12 +1367,12 @@ Freigeben:
             Dim sServerFile As String
 
             For iFileCount = 0 To fList.Count - 1 Step 1
-                If fList.Item(iFileCount).FileName.ToString = SWelcheVErsion Then
-                    sClientFile = "SBK_ERG\" & fList.Item(iFileCount).FileName.ToString
-                    sServerFile = SErgebnisPfad & fList.Item(iFileCount).FileName.ToString
+                If fList.Item(iFileCount).FileName = SWelcheVErsion Then
+                    sClientFile = "SBK_ERG\" & fList.Item(iFileCount).FileName
+                    sServerFile = SErgebnisPfad & fList.Item(iFileCount).FileName
                     r.CopyFileFromDevice(sServerFile, sClientFile, True)
                     Application.DoEvents()
-                    If IO.File.Exists(SErgebnisPfad & fList.Item(iFileCount).FileName.ToString) Then
+                    If IO.File.Exists(SErgebnisPfad & fList.Item(iFileCount).FileName) Then
                         bRetVal = True
                     End If
                 End If
@@ -1398,7 +1388,6 @@ Freigeben:
                 r.CopyFileToDevice(sLokalPfad & "W_SBK.exe", "\SBK_ERG\SBK\W_SBK.exe", True)
                 Return True
             Catch ex As Exception
-                Dim SE As Exception = ex
                 CopieProgrammW_SBK = False
                 MsgBox(Err.Description)
                 Application.DoEvents()
@@ -1411,12 +1400,12 @@ Freigeben:
             Dim sClientFile As String
             Dim sServerFile As String
             For iFileCount = 0 To fList.Count - 1 Step 1
-                sClientFile = "SBK_ERG\Unterschriften\" & fList.Item(iFileCount).FileName.ToString
+                sClientFile = "SBK_ERG\Unterschriften\" & fList.Item(iFileCount).FileName
                 If Microsoft.VisualBasic.Left(SErgebnisPfad, 6) = "file:\" Then SErgebnisPfad = Microsoft.VisualBasic.Right(SErgebnisPfad, Len(SErgebnisPfad) - 6)
-                sServerFile = SErgebnisPfad & fList.Item(iFileCount).FileName.ToString
+                sServerFile = SErgebnisPfad & fList.Item(iFileCount).FileName
                 r.CopyFileFromDevice(sServerFile, sClientFile, True)
                 Application.DoEvents()
-                If Not IO.File.Exists(SErgebnisPfad & fList.Item(iFileCount).FileName.ToString) Then
+                If Not IO.File.Exists(SErgebnisPfad & fList.Item(iFileCount).FileName) Then
                     bRetVal = False
                 End If
 
@@ -1435,7 +1424,7 @@ Freigeben:
             Dim sServerFile As String
             Try
                 For iFileCount = 0 To fList.Count - 1 Step 1
-                    sServerFile = SVerzeichnis & fList.Item(iFileCount).FileName.ToString
+                    sServerFile = SVerzeichnis & fList.Item(iFileCount).FileName
                     r.DeleteDeviceFile(sServerFile)
                 Next
             Catch
