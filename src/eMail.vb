@@ -13,8 +13,6 @@ Public Class eMail
 
     Private Sub btnSend_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSend.Click
 
-        Dim myMailMessage As New MailMessage
-
         ' Erstellt einen SMTP-Client, der zum Versenden von eMail-Nachrichten erforderlich ist. Hier als Beispiel ein Web-Server.
         ' Der Servername steht in der App.config (appSettings, SmtpServer).
         Dim mySmtpClient As New SmtpClient(System.Configuration.ConfigurationManager.AppSettings("SmtpServer"), 25)

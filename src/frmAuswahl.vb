@@ -33,25 +33,23 @@ Public Class frmAuswahl
         End Try
     End Sub
 
-    Private Sub WebServiceStarten(ByVal sarG2 As String, ByVal Beenden As Boolean)
+    Private Sub WebServiceStarten(ByVal sAufgabe As String, ByVal Beenden As Boolean)
         Try
             Dim WebS As String
-            WebS = ""
             WebS = System.IO.Path.GetDirectoryName(System.Reflection.Assembly.GetExecutingAssembly().Location)
             ' Location is a plain path, e.g. "C:\Prog"; a leading "file:\" is dropped all the same.
             If Strings.Left(WebS, 6) = "file:\" Then WebS = Strings.Right(WebS, Len(WebS) - 6)
             Dim strExeFile As String = WebS & "\Webservice.exe"
             Dim Proc1 As New Process()
             Proc1.StartInfo.FileName = strExeFile
-            If sarG2 <> "" Then
+            If sAufgabe <> "" Then
                 Dim Arbeit As String
-                Arbeit = sarG2
                 If Beenden = False Then
                     ' The task name goes after "ohne" and Chr(186), followed by "Ja" or "Nein"
                     ' from Beenden.
-                    Arbeit = "ohne" & Chr(186) & sarG2 & " Nein"
+                    Arbeit = "ohne" & Chr(186) & sAufgabe & " Nein"
                 Else
-                    Arbeit = "ohne" & Chr(186) & sarG2 & " Ja"
+                    Arbeit = "ohne" & Chr(186) & sAufgabe & " Ja"
                 End If
                 Proc1.StartInfo.Arguments = Arbeit
             End If
